@@ -58,9 +58,11 @@ Public Class urlExaminer
             myCook.Domain = CookieDomain
             myContainer.Add(myCook)
             WebReq.CookieContainer = myContainer
+            WebReq.Timeout = WebpageTimeout * 1000 'WebpageTimeout is in seconds.
             Dim WebResp As HttpWebResponse = WebReq.GetResponse()
             Dim myReader As StreamReader = New StreamReader(WebResp.GetResponseStream)
             Dim x As String = myReader.ReadToEnd
+            WebResp.Close() 'hands the connection back; unclosed responses stall every request after the second.
             ReadWebPage = x
         Catch myErr As Exception
             WriteLog(LogsFolder, "(ReadWebPage) - " & myErr.Message)
@@ -119,7 +121,12 @@ Public Class urlExaminer
     End Sub
     'check to see if the liscense key has a valid UID.
     Public Sub PopValidKey()
-        If InStr(TripleDESDecode(Key, "kdcsa"), UID) = 0 Then
+        Dim Decoded As String = ""
+        Try
+            Decoded = TripleDESDecode(Key, "kdcsa")
+        Catch myErr As Exception 'a key that cannot be decoded is an invalid key.
+        End Try
+        If InStr(Decoded, UID) = 0 Then
             ValidKey = False
             WriteLog(LogsFolder, "Invalid Key - Only the first URL will be monitored.")
         Else
@@ -244,7 +251,7 @@ Public Class urlExaminer
             GetSites()
             tmrMain = New System.Timers.Timer
             AddHandler tmrMain.Elapsed, AddressOf tmrMain_Elapsed
-            tmrMain.Interval = LoopInterval
+            tmrMain.Interval = LoopInterval * 1000 'LoopInterval is in seconds.
             tmrMain.Enabled = True
             tmrMain.Start()
             WriteLog(LogsFolder, "Service Start")
