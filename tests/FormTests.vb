@@ -153,7 +153,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub C7_OpenFillsEveryFieldAndAppendsTheUrlLines()
+    Public Sub C7_OpenFillsEveryFieldAndReplacesTheUrlLines()
         Dim logs = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, Path.GetRandomFileName)).FullName
         Dim saved = Path.Combine(logs, "urlExaminerConfig.xml")
         Using f = Opened()
@@ -171,7 +171,7 @@ Public Class FormTests
             Assert.Equal({logs & "\", "127.0.0.1", "user", "secret", "from@example.com", "reply@example.com", "2525", "150", "5", "1", "KEYTEXT", "false"},
                          {f.txtLogsFolder.Text, f.txtSMTPServer.Text, f.txtSMTPID.Text, f.txtSMTPPassword.Text, f.txtFromAddress.Text, f.txtReplyToAddress.Text,
                           f.txtSMTPPort.Text, f.txtInterval.Text, f.txtTimeout.Text, f.txtConcurentFailureWatermark.Text, f.txtKey.Text, f.cmbVerbose.Text})
-            Assert.Equal({"kept", Entry, "http://127.0.0.1/b|ok|1:00pm|2:00pm|n@example.com|p@example.com|||"}, f.lstUrls.Items.Cast(Of String))
+            Assert.Equal({Entry, "http://127.0.0.1/b|ok|1:00pm|2:00pm|n@example.com|p@example.com|||"}, f.lstUrls.Items.Cast(Of String))
         End Using
     End Sub
 

@@ -216,9 +216,11 @@ Public Class ServiceTests
         Assert.Equal(4, Smtp.Mails.Count)
     End Sub
 
-    <Fact>
-    Public Sub U2_InsideTheQuietHoursFailuresAreMailedButNotPaged()
-        SaveConfig("", 150, 5, Site("welcome", "12:00am", "11:59:59pm"))
+    <Theory>
+    <InlineData("12:00am", "11:59:59pm")>
+    <InlineData("11:59:59pm", "11:59:58pm")>
+    Public Sub U2_InsideTheQuietHoursFailuresAreMailedButNotPaged(ByVal quietStart As String, ByVal quietEnd As String)
+        SaveConfig("", 150, 5, Site("welcome", quietStart, quietEnd))
         Service.GetSettings()
         Service.GetSites()
         Pages.Page = "maintenance"
@@ -247,9 +249,11 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
-    Public Sub U4_StopEndsTheChecks()
+    Public Sub U4_ChecksRunOneAtATimeAndStopEndsThem()
         SaveConfig("", 1, 5, Site("welcome"))
+        Service.Halt() ' a start that failed before its timer leaves nothing to stop
         Pages.Page = "welcome"
+        Pages.Delay = 1500 ' longer than the interval
         Service.Start()
         Dim waited = Stopwatch.StartNew()
         Do Until Log().Contains("Finish Check Sites") OrElse waited.ElapsedMilliseconds > 5000
@@ -257,9 +261,13 @@ Public Class ServiceTests
         Loop
         Service.Halt()
         Assert.Null(Service.Timer)
-        Thread.Sleep(300)
+        Do Until Log().TrimEnd.EndsWith("Finish Check Sites **************") OrElse waited.ElapsedMilliseconds > 8000
+            Thread.Sleep(100)
+        Loop
         Dim checks = Log()
-        Assert.Contains("Start Check Sites", checks)
+        Dim marks = String.Concat(checks.Split({vbLf}, StringSplitOptions.None).Where(Function(l) l.Contains(" Check Sites ")).Select(Function(l) If(l.Contains("Start"), "S", "F")))
+        Assert.StartsWith("SF", marks)
+        Assert.DoesNotContain("SS", marks)
         Thread.Sleep(2500)
         Assert.Equal(checks, Log())
     End Sub
@@ -287,5 +295,18 @@ Public Class ServiceTests
 
         Service.SendMail("from@example.com", "reply@example.com", "notify@example.com", "subject", "  ", False)
         Assert.Single(Smtp.Mails)
+    End Sub
+
+    <Fact>
+    Public Sub Errors_AnEmptyPagerAddressIsLoggedAndTheOutageMailStillGoes()
+        SaveConfig("", 150, 5, Pages.Url & "|welcome|12:00am|12:00am|notify@example.com||||")
+        Service.GetSettings()
+        Service.GetSites()
+        Pages.Page = "maintenance"
+        Service.CheckSites()
+        Service.CheckSites()
+        Assert.Contains("(SendMail) - ", Log())
+        Assert.Contains("<Site Offline>", Smtp.Mails.Last)
+        Assert.Equal(0, Service.Site(1).CurrentFailureCount)
     End Sub
 End Class

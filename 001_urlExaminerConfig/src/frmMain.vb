@@ -588,12 +588,11 @@ Public Class frmMain
             Dim i As Integer
             oDoc.XmlResolver = Nothing
             oDoc.Load(Path)
+            lstUrls.Items.Clear() 'the opened file's URLs replace those shown; a file that fails to load leaves them.
             ' Every child of Websites is taken, whatever its element name.
             oNodeList = oDoc.SelectNodes("/urlExaminer/Websites")
             For Each oNode In oNodeList
                 For i = 0 To oNode.ChildNodes.Count - 1 'populate the collection.
-                    ' Items are appended and the current list is not cleared first, so opening a
-                    ' file adds its URLs to any already shown.
                     lstUrls.Items.Add(oNode.ChildNodes.Item(i).InnerText)
                 Next
             Next

@@ -219,7 +219,8 @@ Public Class urlExaminer
                 'we must have a failure count before we should send out email and text messages.
                 If ClassHolder.CurrentFailureCount > ConcurentFailureWatermark Then
                     'check to see if we are sending out alerts at this time or not.
-                    If Now.ToLongTimeString > ClassHolder.IgnoreNotifyStartTime And Now.ToLongTimeString < ClassHolder.IgnoreNotifyEndTime Then
+                    'a window that ends before it starts runs across midnight.
+                    If (Now.ToLongTimeString > ClassHolder.IgnoreNotifyStartTime And Now.ToLongTimeString < ClassHolder.IgnoreNotifyEndTime) Or (ClassHolder.IgnoreNotifyStartTime > ClassHolder.IgnoreNotifyEndTime And (Now.ToLongTimeString > ClassHolder.IgnoreNotifyStartTime Or Now.ToLongTimeString < ClassHolder.IgnoreNotifyEndTime)) Then
                         ClassHolder.EmailFailureCount = 0
                     Else
                         'ok, we are now sending out emails... and even text messages :*(
@@ -262,13 +263,19 @@ Public Class urlExaminer
 
     'timer event to watch the sites.
     Protected Sub tmrMain_Elapsed(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs)
-        WriteLog(LogsFolder, "************** Start Check Sites **************")
-        CheckSites()
-        WriteLog(LogsFolder, "************** Finish Check Sites **************")
+        If Not Threading.Monitor.TryEnter(myCollection) Then Exit Sub 'the last check is still running; skip this one.
+        Try
+            WriteLog(LogsFolder, "************** Start Check Sites **************")
+            CheckSites()
+            WriteLog(LogsFolder, "************** Finish Check Sites **************")
+        Finally
+            Threading.Monitor.Exit(myCollection)
+        End Try
     End Sub
 
     'disable the timer object
     Protected Overloads Overrides Sub OnStop()
+        If tmrMain Is Nothing Then Exit Sub 'a start that failed before making the timer left nothing to stop.
         tmrMain.Enabled = False
         tmrMain.Stop()
         tmrMain = Nothing
@@ -286,25 +293,25 @@ Public Class urlExaminer
         Dim mailBody As String = ""
         Dim MySMTPCredentials As NetworkCredential
 
-        MyMailMessage.To.Add(myto)
-        MyMailMessage.From = New MailAddress(myFromAddress)
-        MyMailMessage.ReplyTo = New MailAddress(myReplyToAddress)
-        MyMailMessage.DeliveryNotificationOptions = System.Net.Mail.DeliveryNotificationOptions.OnFailure
-        If HTMLBody = True Then
-            MyMailMessage.IsBodyHtml = True
-        Else
-            MyMailMessage.IsBodyHtml = False
-        End If
-        MyMailMessage.Priority = MailPriority.High
-        MyMailMessage.Subject = mySubject
-        MyMailMessage.Body = myBody
-        MySmtpClient.DeliveryMethod = SmtpDeliveryMethod.Network
-        MySmtpClient.Host = SMTPServerName
-        MySmtpClient.Port = SMTPPort
-        MySMTPCredentials = New NetworkCredential(SMTPUserID, SMTPPassword)
-        MySmtpClient.Credentials = MySMTPCredentials
+        Try 'an empty or malformed address is logged like a failed send, and the check goes on.
+            MyMailMessage.To.Add(myto)
+            MyMailMessage.From = New MailAddress(myFromAddress)
+            MyMailMessage.ReplyTo = New MailAddress(myReplyToAddress)
+            MyMailMessage.DeliveryNotificationOptions = System.Net.Mail.DeliveryNotificationOptions.OnFailure
+            If HTMLBody = True Then
+                MyMailMessage.IsBodyHtml = True
+            Else
+                MyMailMessage.IsBodyHtml = False
+            End If
+            MyMailMessage.Priority = MailPriority.High
+            MyMailMessage.Subject = mySubject
+            MyMailMessage.Body = myBody
+            MySmtpClient.DeliveryMethod = SmtpDeliveryMethod.Network
+            MySmtpClient.Host = SMTPServerName
+            MySmtpClient.Port = SMTPPort
+            MySMTPCredentials = New NetworkCredential(SMTPUserID, SMTPPassword)
+            MySmtpClient.Credentials = MySMTPCredentials
 
-        Try
             MySmtpClient.Send(MyMailMessage)
         Catch myErr As Exception
             WriteLog(LogsFolder, "(SendMail) - " & myErr.Message)
