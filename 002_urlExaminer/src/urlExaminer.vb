@@ -38,9 +38,7 @@ Public Class urlExaminer
     'initially written to provide the ability to monitor an IBM Workplace Web Content v2 website by allowing you to set
     'the WCMDesignMode=edit cookie.
     Public Function ReadWebPage(ByVal URL As String, Optional ByVal CookieName As String = "CookieName", Optional ByVal CookieValue As String = "CookieValue", Optional ByVal CookieDomain As String = "CookieDomain") As String
-        Dim ck As New Cookie
         Dim myCook As New Cookie
-        Dim CookieContainer As New Cookie
         If CookieName = "" Then
             CookieName = "CookieName"
         End If
@@ -61,9 +59,9 @@ Public Class urlExaminer
             WebReq.Timeout = WebpageTimeout * 1000 'WebpageTimeout is in seconds.
             Dim WebResp As HttpWebResponse = WebReq.GetResponse()
             Dim myReader As StreamReader = New StreamReader(WebResp.GetResponseStream)
-            Dim x As String = myReader.ReadToEnd
+            Dim PageText As String = myReader.ReadToEnd
             WebResp.Close() 'hands the connection back; unclosed responses stall every request after the second.
-            ReadWebPage = x
+            ReadWebPage = PageText
         Catch myErr As Exception
             WriteLog(LogsFolder, "(ReadWebPage) - " & myErr.Message)
             ReadWebPage = myErr.Message
@@ -290,7 +288,6 @@ Public Class urlExaminer
 
         Dim MyMailMessage As New MailMessage
         Dim MySmtpClient As New SmtpClient
-        Dim mailBody As String = ""
         Dim MySMTPCredentials As NetworkCredential
 
         Try 'an empty or malformed address is logged like a failed send, and the check goes on.
