@@ -189,7 +189,7 @@ Public Class urlExaminer
     Public Sub WriteLog(ByVal LogFolder As String, ByVal Entry As String)
         Dim strWrite As StreamWriter
         strWrite = File.AppendText(LogFolder & "urlExaminer-" & Year(Now).ToString & "-" & Month(Now).ToString & "-" & Day(Now).ToString & ".log")
-        strWrite.WriteLine(DateAndTime.Now.ToString & Chr(9) & Entry)
+        strWrite.WriteLine(DateAndTime.Now.ToString & vbTab & Entry)
         strWrite.Close()
         strWrite.Dispose()
     End Sub
@@ -203,7 +203,7 @@ Public Class urlExaminer
                 ClassHolder.CurrentFailureCount = 0
                 ClassHolder.EmailFailureCount = 0
                 If LCase(Verbose) Then
-                    WriteLog(LogsFolder, Now.ToString & Chr(9) & ClassHolder.SiteName & Chr(9) & Now & Chr(9) & "Online" & Chr(9) & "Current Failures/Total Failure Count: " & ClassHolder.CurrentFailureCount & "/" & ClassHolder.TotalFailureCount)
+                    WriteLog(LogsFolder, Now.ToString & vbTab & ClassHolder.SiteName & vbTab & Now & vbTab & "Online" & vbTab & "Current Failures/Total Failure Count: " & ClassHolder.CurrentFailureCount & "/" & ClassHolder.TotalFailureCount)
                 End If
             Else
                 'Keyword NOT Found, site is down, begining to watch for extended downtime...
@@ -211,7 +211,7 @@ Public Class urlExaminer
                 ClassHolder.TotalFailureCount += 1
                 ClassHolder.EmailFailureCount += 1
                 'log offline
-                WriteLog(LogsFolder, Now.ToString & Chr(9) & ClassHolder.SiteName & Chr(9) & Now & Chr(9) & "Offline" & Chr(9) & "Concurent Failures/Total Failure Count: " & ClassHolder.CurrentFailureCount & "/" & ClassHolder.TotalFailureCount)
+                WriteLog(LogsFolder, Now.ToString & vbTab & ClassHolder.SiteName & vbTab & Now & vbTab & "Offline" & vbTab & "Concurent Failures/Total Failure Count: " & ClassHolder.CurrentFailureCount & "/" & ClassHolder.TotalFailureCount)
                 'send a single failure email, this should only go out to the development team typically
                 SendMail(FromAddress, ReplyTo, ClassHolder.SiteNotifyEmail, "urlExaminer:<Warning Single Failure><" & ClassHolder.SiteName & "> " & Now() & " Concurent Failures/Total Failure Count: " & ClassHolder.CurrentFailureCount & "/" & ClassHolder.TotalFailureCount, holder, True)
                 'we must have a failure count before we should send out email and text messages.
