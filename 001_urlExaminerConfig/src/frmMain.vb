@@ -68,13 +68,12 @@ Public Class frmMain
 
     End Function
     Public Sub WriteConfigFile(ByVal FullPath As String)
-        Dim strEncoding As System.Text.Encoding
         Dim objXMLDoc As XmlTextWriter
         Dim i As Integer
         Try
             ' With a Nothing encoding, XmlTextWriter writes UTF-8 and leaves the encoding
             ' attribute out of the declaration.
-            objXMLDoc = New XmlTextWriter(FullPath, strEncoding)
+            objXMLDoc = New XmlTextWriter(FullPath, Nothing)
             objXMLDoc.WriteStartDocument() ' Write XML header
             ' The root and element names must match what PopFile and PopUrls select, including the
             ' spelling of ConcurentFailureWatermark. If one side is renamed, reopening the file
