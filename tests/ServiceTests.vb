@@ -36,7 +36,7 @@ Public Class ServiceTests
         Public Function Field(ByVal name As String) As Object
             Return GetType(urlExaminer.urlExaminer).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Me)
         End Function
-        Public Function Site(ByVal index As Integer) As urlExaminer.SiteClass
+        Public Function MonitoredSite(ByVal index As Integer) As urlExaminer.SiteClass
             Return Field("myCollection")(index)
         End Function
     End Class
@@ -207,12 +207,12 @@ Public Class ServiceTests
         Assert.Contains("Subject: urlExaminer:<" & Pages.Url & ">", Smtp.Mails(2))
         Assert.Contains("RCPT TO:<notify@example.com>", Smtp.Mails(3))
         Assert.Contains("Subject: urlExaminer:<Site Offline><" & Pages.Url & ">", Smtp.Mails(3))
-        Assert.Equal(0, Service.Site(1).CurrentFailureCount)
-        Assert.Equal(2, Service.Site(1).TotalFailureCount)
+        Assert.Equal(0, Service.MonitoredSite(1).CurrentFailureCount)
+        Assert.Equal(2, Service.MonitoredSite(1).TotalFailureCount)
 
         Pages.Page = "welcome back"
         Service.CheckSites()
-        Assert.Equal(0, Service.Site(1).EmailFailureCount)
+        Assert.Equal(0, Service.MonitoredSite(1).EmailFailureCount)
         Assert.Equal(4, Smtp.Mails.Count)
     End Sub
 
@@ -229,7 +229,7 @@ Public Class ServiceTests
         Service.CheckSites()
         Assert.Equal(3, Smtp.Mails.Count)
         Assert.All(Smtp.Mails, Sub(mail) Assert.Contains("<Warning Single Failure>", mail))
-        Assert.Equal(3, Service.Site(1).CurrentFailureCount)
+        Assert.Equal(3, Service.MonitoredSite(1).CurrentFailureCount)
     End Sub
 
     <Fact>
@@ -307,6 +307,6 @@ Public Class ServiceTests
         Service.CheckSites()
         Assert.Contains("(SendMail) - ", Log())
         Assert.Contains("<Site Offline>", Smtp.Mails.Last)
-        Assert.Equal(0, Service.Site(1).CurrentFailureCount)
+        Assert.Equal(0, Service.MonitoredSite(1).CurrentFailureCount)
     End Sub
 End Class
